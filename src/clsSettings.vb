@@ -23,7 +23,7 @@ Public Class clsSettings
 
             strBinPath = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName)
 
-            strXmlFile = strBinPath & "\" & "AppSettings.xml"
+            strXmlFile = Path.Combine(strBinPath, "AppSettings.xml")
             Return strXmlFile
         End Get
     End Property

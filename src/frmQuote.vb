@@ -97,7 +97,7 @@ Public Class frmQuote
         If strContent.ToString.Trim.Length > 0 Then
             Try
                 '-- File name
-                Dim strCSVFile As String = g_strExportQuoteDir & "\" & m_guidQuoteRecID.ToString & ".csv"
+                Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString & ".csv")
                 clsMethods.CreateCSVFile(strContent.ToString, strCSVFile, False)
             Catch ex As Exception
             End Try
@@ -108,7 +108,7 @@ Public Class frmQuote
         If strContent.ToString.Trim.Length > 0 Then
             Try
                 '-- File name 
-                Dim strCSVFile As String = g_strExportQuoteDetailsDir & "\" & m_guidQuoteRecID.ToString & ".csv"
+                Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString & ".csv")
                 clsMethods.CreateCSVFile(strContent.ToString, strCSVFile, False)
             Catch ex As Exception
 
@@ -243,6 +243,13 @@ Public Class frmQuote
 
         ' The expanded grid overlaps the other controls, so it must be on top.
         gridView.BringToFront()
+    End Sub
+    Private Sub gridView_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gridView.MouseDown
+        ' A press on a line starts the long-press count; tmrLongPress_Tick opens the menu there.
+        m_intCurrRowIndex = gridView.HitTest(e.X, e.Y).Row
+        m_ptCurrMouseLocation = New Point(e.X, e.Y)
+        m_intLongPress = 0
+        tmrLongPress.Enabled = m_intCurrRowIndex >= 0
     End Sub
     Private Sub gridView_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles gridView.MouseUp
         m_intLongPress = 0

@@ -105,6 +105,24 @@ Public Class frmQuoteRivet2
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows the lines of the quote with their count and the sum of their Amount. Until a quote
+    ''' exists, the empty table keeps the grid bound and the total at $0.
+    ''' </summary>
+    Private Sub LoadQuoteDetails()
+        If m_guidQuoteRecID <> Guid.Empty Then
+            m_dtQuoteDetail = clsDBQuoteDetails.GetQuoteRecords(m_guidQuoteRecID)
+        End If
+        gridView.DataSource = m_dtQuoteDetail
+        lblTotalRecord.Text = m_dtQuoteDetail.Rows.Count.ToString
+
+        Dim decTotal As Decimal = 0
+        For Each drLine As DataRow In m_dtQuoteDetail.Rows
+            If Not IsDBNull(drLine("Amount")) Then decTotal += CDec(drLine("Amount"))
+        Next
+        lblInvoiceTotal.Text = "$" & decTotal.ToString("0.00")
+    End Sub
+
 #End Region
 
 #Region "Export Data"
@@ -119,7 +137,7 @@ Public Class frmQuoteRivet2
             Try
                 ' The quote and its lines are written under the same name, the quote's Guid, in
                 ' two different export directories.
-                Dim strExportFilePath As String = g_strExportQuoteDir & "\" & m_guidQuoteRecID.ToString() & ".csv"
+                Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString() & ".csv")
                 clsMethods.CreateCSVFile(strCSVData.ToString, strExportFilePath, False)
             Catch ex As Exception
             End Try
@@ -133,7 +151,7 @@ Public Class frmQuoteRivet2
 
         If strCSVData.ToString.Trim.Length > 0 Then
             Try
-                Dim strExportFilePath As String = g_strExportQuoteDetailsDir & "\" & m_guidQuoteRecID.ToString() & ".csv"
+                Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString() & ".csv")
                 clsMethods.CreateCSVFile(strCSVData.ToString, strExportFilePath, False)
             Catch ex As Exception
             End Try
@@ -392,6 +410,16 @@ Public Class frmQuoteRivet2
     End Sub
 
 #Region "Context Menu"
+
+    Private Sub gridView_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+
+        ' A press on a line starts the long-press count; tmrLongPress_Tick opens the menu there.
+        m_intCurrRowIndex = gridView.HitTest(e.X, e.Y).Row
+        m_ptCurrMouseLocation = New Point(e.X, e.Y)
+        m_intLongPress = 0
+        tmrLongPress.Enabled = m_intCurrRowIndex >= 0
+
+    End Sub
 
     ''' <summary>
     ''' Releasing the press resets the count and stops the timer, so a tap shorter than 1000 ms

@@ -142,7 +142,7 @@ Public Class frmSoftwareUpdate
 
         'Run the downloaded cab file
         Dim lpFile As String
-        lpFile = GetCurrentDirectory() & "\" & m_strDownloadFileName
+        lpFile = Path.Combine(GetCurrentDirectory(), m_strDownloadFileName)
 
         Dim strLength As Integer = lpFile.Length * 2 + 2
 
@@ -258,7 +258,7 @@ Public Class frmSoftwareUpdate
         maxVal = CInt(Fix(m_resp.ContentLength))
         pbProgress.Invoke(New EventHandler(AddressOf SetProgressMax))
 
-        m_fs = New FileStream(GetCurrentDirectory() & "\" & m_strDownloadFileName, FileMode.Create)
+        m_fs = New FileStream(Path.Combine(GetCurrentDirectory(), m_strDownloadFileName), FileMode.Create)
         m_resp.GetResponseStream.BeginRead(dataBuffer, 0, DataBlockSize, AddressOf OnDataRead, Me)
     End Sub
 

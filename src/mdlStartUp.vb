@@ -51,7 +51,7 @@ Module mdlStartUp
         g_strDevice = g_AppSettings.Device
         g_strDefaultLocation = g_AppSettings.DefaultLocation
         g_intBranchID = g_AppSettings.BranchID
-        g_intGarneTecID = g_AppSettings.GarneTecID
+        g_intRivetMiningID = g_AppSettings.RivetMiningID
         g_strSupplierCode = g_AppSettings.SupplierCode
     End Sub
 
