@@ -127,7 +127,7 @@ Public Class frmSoftwareUpdate
 
     Private Sub EnableUpdateButton(ByVal blnEnable As Boolean)
         m_EnableButton = blnEnable
-        Me.btnUpdate.Invoke(New EventHandler(AddressOf EnableUpdateButton))
+        Me.Invoke(New EventHandler(AddressOf EnableUpdateButton))
     End Sub
 
     Private Sub CheckUpdate()

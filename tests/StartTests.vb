@@ -1,0 +1,87 @@
+''' <summary>
+''' The start: the splash's database work, the software update check and the scanner.
+''' </summary>
+Public Class StartTests
+
+    Private Shared ReadOnly s_arrTables As String() = {"tbUsers", "tbDBVersion", "tbQuotes", "tbQuoteDetails", "tbSalesMan", "tbProducts", "tbBranches", "tbAccounts"}
+
+    <Fact>
+    Public Sub Splash_CreatesTheDatabasePassesTheUpdateCheckAndEnablesTheScanner()
+        UseNewDataFolder()
+        g_strDevice = "Intermec"
+        g_AppSettings.SoftwareUpdateDate = New Date(2000, 1, 1)
+        Using server As New UpdateServer({1, 2, 3}, New Date(1999, 6, 1))
+            g_AppSettings.SoftwareUpdateURL = server.Url
+            Ui.Run(Sub()
+                       Using frm As New frmSplash
+                           frm.ShowDialog()
+                       End Using
+                   End Sub)
+        End Using
+
+        Assert.Empty(Ui.Messages)
+        For Each strTable As String In s_arrTables
+            Assert.True(mdlSQLCE.SQLCECheckTableExists(strTable, g_strConnectionStringCE), strTable)
+        Next
+        Assert.Equal("1.0.0.1", Scalar("SELECT [Value] FROM tbDBVersion WHERE [Property] = 'DatabaseVersion'"))
+        Assert.NotNull(g_ScannerIntermec)
+        clsIntermec.DisposeScanner()
+    End Sub
+
+    <Fact>
+    Public Sub SoftwareUpdate_NewerFileIsOfferedDownloadedHandedOnAndDated()
+        Dim strExeDir As String = Path.GetDirectoryName(GetType(frmSoftwareUpdate).Assembly.Location)
+        Dim arrContent As Byte() = Enumerable.Range(0, 200000).Select(Function(i) CByte(i Mod 251)).ToArray()
+        Dim dtServed As New Date(2026, 3, 4, 5, 6, 7, DateTimeKind.Utc)
+        g_AppSettings.SoftwareUpdateDate = New Date(2000, 1, 1)
+        Try
+            Using server As New UpdateServer(arrContent, dtServed)
+                g_AppSettings.SoftwareUpdateURL = server.Url
+                Ui.OnForm(Of frmSoftwareUpdate)(Sub(f) f.btnUpdate.PerformClick(), Function(f) f.btnUpdate.Visible)
+                Dim drResult As DialogResult
+                Ui.Run(Sub()
+                           Using frm As New frmSoftwareUpdate(True)
+                               drResult = frm.ShowDialog()
+                           End Using
+                       End Sub)
+                Assert.Equal(DialogResult.OK, drResult)
+            End Using
+
+            Assert.Equal(arrContent, File.ReadAllBytes(Path.Combine(strExeDir, "NewUpdate.cab")))
+            Assert.Equal(dtServed, g_AppSettings.SoftwareUpdateDate.ToUniversalTime())
+            Assert.Equal(dtServed, clsSettings.LoadSettings().SoftwareUpdateDate.ToUniversalTime())
+
+            ' The next check finds the same file no newer and closes by itself.
+            Using server As New UpdateServer(arrContent, dtServed)
+                g_AppSettings.SoftwareUpdateURL = server.Url
+                Ui.Run(Sub()
+                           Using frm As New frmSoftwareUpdate(True)
+                               frm.ShowDialog()
+                           End Using
+                       End Sub)
+            End Using
+            Assert.Empty(Ui.Messages)
+        Finally
+            File.Delete(Path.Combine(strExeDir, "NewUpdate.cab"))
+            File.Delete(clsSettings.SettingsFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Scan_FillsTheWorkOrderOfTheRivetQuoteScreen()
+        UseNewDatabase()
+        g_strDevice = "Intermec"
+        Dim input As New ScanInput
+        Console.SetIn(input)
+        Ui.OnForm(Of frmQuoteRivet)(Sub(f) input.Scan("WO-SCAN-1"), Function(f) Form.ActiveForm Is f)
+        Ui.OnForm(Of frmQuoteRivet)(Sub(f) f.btnCancel.PerformClick(), Function(f) f.txtWorkOrderNo.Text = "WO-SCAN-1")
+        Ui.Run(Sub()
+                   Using frm As New frmQuoteRivet
+                       clsIntermec.EnableScanner()
+                       frm.ShowDialog()
+                   End Using
+               End Sub)
+        clsIntermec.DisposeScanner()
+    End Sub
+
+End Class
