@@ -37,14 +37,14 @@ Public Class frmSync
                 sBuff = ""
                 Cursor.Current = Cursors.WaitCursor
                 Do Until SReader.EndOfStream
-                    sName.AppendLine(SReader.ReadLine())
+                    sName.Append(SReader.ReadLine()).Append(vbCrLf)
                 Loop
                 Cursor.Current = Cursors.Default
                 SReader.Dispose()
                 SReader.Close()
 
                 sBuff = sName.ToString()
-                ' AppendLine ends each line with CrLf, so splitting on Cr leaves a leading Lf on
+                ' Each line is ended with CrLf, so splitting on Cr leaves a leading Lf on
                 ' every later row and one trailing element; the Trim calls below remove those.
                 Dim arrRows() As String = sBuff.Split(ControlChars.Cr)
 

@@ -176,12 +176,20 @@ Friend NotInheritable Class Ui
     End Sub
 
     ''' <summary>
-    ''' A press held on the middle of a grid cell, as the handheld's stylus gives it.
+    ''' The stylus pressed down on the middle of a grid cell, then lifted.
     ''' </summary>
     Friend Shared Sub PressOnCell(ByVal grid As DataGrid, ByVal intRow As Integer, ByVal intColumn As Integer)
         Dim rect As Drawing.Rectangle = grid.GetCellBounds(intRow, intColumn)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2, 0)
-        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {e})
+        Mouse(grid, "OnMouseDown", rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2)
+    End Sub
+
+    Friend Shared Sub Release(ByVal grid As DataGrid)
+        Mouse(grid, "OnMouseUp", 0, 0)
+    End Sub
+
+    Private Shared Sub Mouse(ByVal grid As DataGrid, ByVal strMethod As String, ByVal intX As Integer, ByVal intY As Integer)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, intX, intY, 0)
+        GetType(Control).GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {e})
     End Sub
 
 End Class

@@ -4,7 +4,7 @@
 # line 'N passed, N failed'.
 set -uo pipefail
 cd "$(dirname "$0")/.."
-dotnet build tests -c Release -nologo -v q || exit 1
+dotnet build tests -c Release -nologo -v q -clp:ErrorsOnly || exit 1
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe"
 out=$(mktemp)
