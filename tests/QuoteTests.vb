@@ -133,6 +133,7 @@ Public Class QuoteTests
         UseNewDatabase()
         g_intRivetMiningID = 5690
         g_strSupplierCode = "6I05000"
+        g_strDefaultLocation = "Shop"
         Ui.OnForm(Of frmQuoteRivet)(Sub(f)
                                         f.txtWorkOrderNo.Text = "WO-R1"
                                         f.btnNext.PerformClick()

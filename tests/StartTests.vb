@@ -26,6 +26,7 @@ Public Class StartTests
         Assert.Equal("1.0.0.1", Scalar("SELECT [Value] FROM tbDBVersion WHERE [Property] = 'DatabaseVersion'"))
         Assert.NotNull(g_ScannerIntermec)
         clsIntermec.DisposeScanner()
+        g_strDevice = "Motorola"
     End Sub
 
     <Fact>
@@ -82,6 +83,7 @@ Public Class StartTests
                    End Using
                End Sub)
         clsIntermec.DisposeScanner()
+        g_strDevice = "Motorola"
     End Sub
 
 End Class

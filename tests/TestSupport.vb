@@ -183,6 +183,13 @@ Friend NotInheritable Class Ui
         Mouse(grid, "OnMouseDown", rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2)
     End Sub
 
+    ''' <summary>
+    ''' A tap on a control that is not a button, such as the picture boxes used as buttons.
+    ''' </summary>
+    Friend Shared Sub Tap(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
     Friend Shared Sub Release(ByVal grid As DataGrid)
         Mouse(grid, "OnMouseUp", 0, 0)
     End Sub
