@@ -187,7 +187,7 @@ Public Class frmQuote
         Using frm As New frmAccounts
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 '-- Load new account that user added 
-                cboAccountName.SelectedValue = frm.AccountID
+                cboAccountName.SelectedValue = CInt(frm.AccountID)
             End If
         End Using
     End Sub

@@ -14,8 +14,11 @@ Public Class frmSettings
         txtDefaultLocation.Text = g_strDefaultLocation
     End Sub
     Private Sub SaveGeneralSettings()
+        ' The scanner of the old device is closed and that of the new one opened, as at the start.
+        clsIntermec.DisposeScanner()
         g_strDevice = cboDevice.Text
         g_AppSettings.Device = g_strDevice
+        clsIntermec.EnableScanner()
         g_strDefaultLocation = txtDefaultLocation.Text.Trim
         g_AppSettings.DefaultLocation = g_strDefaultLocation
     End Sub

@@ -32,34 +32,49 @@ Namespace Global.Intermec.DataCollection
         Public Event BarcodeRead As BarcodeReadEventHandler
 
         Private ReadOnly m_objContext As Threading.SynchronizationContext
-        Private m_thrRead As Threading.Thread
         Private m_blnReading As Boolean
+
+        ' One thread reads standard input for every reader; each line goes to the readers reading.
+        Private Shared ReadOnly s_lstReaders As New List(Of BarcodeReader)
+        Private Shared s_thrInput As Threading.Thread
 
         Public Sub New(ByVal strDeviceName As String)
             m_objContext = If(Threading.SynchronizationContext.Current, New Threading.SynchronizationContext)
         End Sub
 
         Public Sub ThreadedRead(ByVal blnEnable As Boolean)
-            m_blnReading = blnEnable
-            If blnEnable AndAlso m_thrRead Is Nothing Then
-                m_thrRead = New Threading.Thread(AddressOf ReadLines)
-                m_thrRead.IsBackground = True
-                m_thrRead.Start()
-            End If
+            SyncLock s_lstReaders
+                m_blnReading = blnEnable
+                If blnEnable AndAlso Not s_lstReaders.Contains(Me) Then s_lstReaders.Add(Me)
+                If s_thrInput Is Nothing OrElse Not s_thrInput.IsAlive Then
+                    s_thrInput = New Threading.Thread(AddressOf ReadLines)
+                    s_thrInput.IsBackground = True
+                    s_thrInput.Start()
+                End If
+            End SyncLock
         End Sub
 
-        Private Sub ReadLines()
+        Private Shared Sub ReadLines()
             Dim strLine As String = Console.In.ReadLine()
             Do While strLine IsNot Nothing
-                If m_blnReading Then
-                    m_objContext.Post(Sub(objData) RaiseEvent BarcodeRead(Me, New BarcodeReadEventArgs(CStr(objData))), strLine)
-                End If
+                SyncLock s_lstReaders
+                    For Each objReader As BarcodeReader In s_lstReaders.Where(Function(r) r.m_blnReading)
+                        objReader.m_objContext.Post(AddressOf objReader.RaiseBarcodeRead, strLine)
+                    Next
+                End SyncLock
                 strLine = Console.In.ReadLine()
             Loop
         End Sub
 
+        Private Sub RaiseBarcodeRead(ByVal objData As Object)
+            RaiseEvent BarcodeRead(Me, New BarcodeReadEventArgs(CStr(objData)))
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
-            m_blnReading = False
+            SyncLock s_lstReaders
+                m_blnReading = False
+                s_lstReaders.Remove(Me)
+            End SyncLock
         End Sub
     End Class
 

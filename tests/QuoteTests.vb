@@ -24,10 +24,18 @@ Public Class QuoteTests
     Public Sub Quote_ItemsByCodeAndBarcode_UpdateALine_DoneExports()
         UseNewDatabase()
         Ui.OnForm(Of frmQuote)(Sub(f)
-                                   f.cboAccountName.SelectedValue = 11
                                    f.txtWorkOrderNo.Text = "WO-1"
-                                   f.btnEnterItem.PerformClick()
+                                   f.btnInputAccount.PerformClick()
                                End Sub, Function(f) f.cboAccountName.Items.Count = 2)
+        Ui.OnForm(Of frmAccounts)(Sub(f)
+                                      f.txtDesc.Text = "acme"
+                                      Ui.Tap(f.btnSearch)
+                                      f.btnSelect.PerformClick()
+                                  End Sub)
+        Ui.OnForm(Of frmQuote)(Sub(f)
+                                   Assert.Equal("Acme Mining", f.cboAccountName.Text)
+                                   f.btnEnterItem.PerformClick()
+                               End Sub)
         EnterItem("ITEM1", "2")
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.lblTotalRecord.Text = "1")
         EnterItem("9300002", "3")

@@ -38,6 +38,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub Settings_BehindTheAdminPassword_AreSavedAndUsedAtOnce()
         UseNewDatabase()
+        g_ScannerIntermec = Nothing
         g_AppSettings.BranchID = -1
         Ui.OnForm(Of frmLogin)(Sub(f) Ui.Tap(f.pbSetting), Function(f) f.cboSalesman.Items.Count = 2)
         Ui.OnForm(Of frmAdminPass)(Sub(f)
@@ -71,9 +72,11 @@ Public Class ScreenTests
             Assert.Equal("Wrong password.", Ui.Messages(0))
             Assert.Equal("Saved successfully!", Ui.Messages(2))
             Assert.Equal({"Intermec", "Yard", "3", "777", "SUP1"}, {g_strDevice, g_strDefaultLocation, CStr(g_intBranchID), CStr(g_intRivetMiningID), g_strSupplierCode})
+            Assert.NotNull(g_ScannerIntermec)
             Dim objSaved As clsSettings = clsSettings.LoadSettings()
             Assert.Equal({"Intermec", "Yard", "3", "777", "SUP1"}, {objSaved.Device, objSaved.DefaultLocation, CStr(objSaved.BranchID), CStr(objSaved.RivetMiningID), objSaved.SupplierCode})
         Finally
+            clsIntermec.DisposeScanner()
             File.Delete(clsSettings.SettingsFile)
             g_AppSettings = New clsSettings
             g_strDevice = g_AppSettings.Device

@@ -78,6 +78,7 @@ Friend NotInheritable Class Ui
 
     Private Shared ReadOnly s_lstSteps As New List(Of UiStep)
     Private Shared ReadOnly s_lstAnswered As New List(Of Form)
+    Private Shared ReadOnly s_dicShown As New Dictionary(Of Form, Date)
     Private Shared s_exFailure As Exception
     Friend Shared ReadOnly Messages As New List(Of String)
     Friend Shared MessageAnswer As DialogResult = DialogResult.Yes
@@ -143,7 +144,7 @@ Friend NotInheritable Class Ui
     End Sub
 
     Private Shared Sub TakeStep(ByVal dtDeadline As Date)
-        Dim arrForms As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso Not s_lstAnswered.Contains(f)).ToArray()
+        Dim arrForms As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.IsHandleCreated AndAlso Not s_lstAnswered.Contains(f)).ToArray()
         If arrForms.Length = 0 Then Return
         Dim frmTop As Form = arrForms.Last()
 
@@ -163,7 +164,9 @@ Friend NotInheritable Class Ui
 
         If s_lstSteps.Count = 0 Then Return
         Dim stpNext As UiStep = s_lstSteps(0)
-        If frmTop.GetType() Is stpNext.FormType AndAlso stpNext.Ready(frmTop) Then
+        ' A screen is used once its start-up timer (100 ms) has run, as a person would.
+        If Not s_dicShown.ContainsKey(frmTop) Then s_dicShown(frmTop) = Date.Now
+        If frmTop.GetType() Is stpNext.FormType AndAlso Date.Now > s_dicShown(frmTop).AddMilliseconds(300) AndAlso stpNext.Ready(frmTop) Then
             s_lstSteps.RemoveAt(0)
             frmTop.BeginInvoke(New Action(Sub()
                                               Try

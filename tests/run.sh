@@ -8,7 +8,7 @@ dotnet build tests -c Release -nologo -v q -clp:ErrorsOnly || exit 1
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe"
 out=$(mktemp)
-xvfb-run -a sh -c 'matchbox-window-manager -use_titlebar no & exec mono "$0" tests/bin/Release/net48/ValtatiaPelviTor.Tests.dll -noshadow -parallel none' "$runner" 2>&1 | tee "$out"
+xvfb-run -a sh -c 'matchbox-window-manager -use_titlebar no & exec mono "$0" tests/bin/Release/net48/ValtatiaPelviTor.Tests.dll -noshadow -parallel none < /dev/null' "$runner" 2>&1 | tee "$out"
 rc=${PIPESTATUS[0]}
 summary=$(grep -a -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$out" | tail -n 1)
 rm -f "$out"
