@@ -42,11 +42,7 @@ Public Class QuoteTests
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.lblTotalRecord.Text = "2")
         EnterItem("ITEM1", "5", "Update")
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnDone.PerformClick(), Function(f) CStr(f.gridView(0, 4)) = "5")
-        Ui.Run(Sub()
-                   Using frm As New frmQuote
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmQuote)
 
         Assert.Equal({"Are you sure?"}, Ui.Messages)
         Dim arrHeader As String() = ReadExport(g_strExportQuoteDir)
@@ -88,11 +84,7 @@ Public Class QuoteTests
                                    guidQuote = f.gridView(0, 1)
                                    f.btnBack.PerformClick()
                                End Sub, Function(f) f.lblTotalRecord.Text = "1")
-        Ui.Run(Sub()
-                   Using frm As New frmQuote
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmQuote)
 
         Assert.Equal({"Item: Rivet gun" & vbCrLf & vbCrLf & "Are you sure you want to delete it?"}, Ui.Messages)
         Dim dtLines As DataTable = clsDBQuoteDetails.GetQuoteRecords(guidQuote)
@@ -106,11 +98,7 @@ Public Class QuoteTests
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.cboAccountName.Items.Count = 2)
         Ui.OnForm(Of frmQuoteAddQty)(Sub(f) f.btnCancel.PerformClick())
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnDone.PerformClick())
-        Ui.Run(Sub()
-                   Using frm As New frmQuote
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmQuote)
 
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tbQuotes"))
         Assert.Empty(Directory.GetFiles(g_strExportQuoteDir))
@@ -126,11 +114,7 @@ Public Class QuoteTests
                                          Assert.Equal("No Record", f.lblItemDesc.Text)
                                          f.btnCancel.PerformClick()
                                      End Sub)
-        Ui.Run(Sub()
-                   Using frm As New frmQuoteAddQty(Guid.Empty, "")
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmQuoteAddQty(Guid.Empty, ""))
 
         Assert.Equal({"Item Not Found!!!"}, Ui.Messages)
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tbQuoteDetails"))
@@ -172,11 +156,7 @@ Public Class QuoteTests
                                          f.menuDelete.PerformClick()
                                      End Sub, Function(f) f.lblInvoiceTotal.Text = "$88.00")
         Ui.OnForm(Of frmQuoteRivet2)(Sub(f) f.btnDone.PerformClick(), Function(f) f.lblTotalRecord.Text = "1")
-        Ui.Run(Sub()
-                   Using frm As New frmQuoteRivet
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmQuoteRivet)
 
         Dim arrHeader As String() = ReadExport(g_strExportQuoteDir)
         Assert.Contains(",""3"",""5690"",""SHOP"",""7"",""WO-R1"",""6I05000"",", arrHeader(1).ToUpper())

@@ -11,27 +11,17 @@ Public Class ScreenTests
                                    f.btnOK.PerformClick()
                                    f.Close()
                                End Sub, Function(f) f.cboSalesman.Items.Count = 2)
-        Ui.Run(Sub()
-                   Using frm As New frmLogin
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmLogin)
         Assert.Equal({"Please setup the Branch!"}, Ui.Messages)
 
         g_AppSettings.BranchID = 3
-        Dim drResult As DialogResult
         Ui.OnForm(Of frmLogin)(Sub(f)
                                    f.btnOK.PerformClick()
                                    f.cboSalesman.SelectedValue = 7
                                    f.btnOK.PerformClick()
                                End Sub, Function(f) f.cboSalesman.Items.Count = 2)
-        Ui.Run(Sub()
-                   Using frm As New frmLogin
-                       drResult = frm.ShowDialog()
-                   End Using
-               End Sub)
+        Assert.Equal(DialogResult.OK, Ui.ShowDialog(Function() New frmLogin))
         Assert.Equal({"Please select a Salesman!"}, Ui.Messages)
-        Assert.Equal(DialogResult.OK, drResult)
         Assert.Equal({"3", "Perth", "7", "Alex"}, {CStr(g_intBranchID), g_strBranchDesc, CStr(g_intSalesmanID), g_strSalesmanName})
     End Sub
 
@@ -62,11 +52,7 @@ Public Class ScreenTests
                                    f.Close()
                                End Sub)
         Try
-            Ui.Run(Sub()
-                       Using frm As New frmLogin
-                           frm.ShowDialog()
-                       End Using
-                   End Sub)
+            Ui.ShowDialog(Function() New frmLogin)
 
             Assert.Equal(3, Ui.Messages.Count)
             Assert.Equal("Wrong password.", Ui.Messages(0))
@@ -89,18 +75,12 @@ Public Class ScreenTests
         g_strBranchDesc = "Perth"
         g_strSalesmanName = "Alex"
         g_strAssemblyVersion = "Version 1.0.1.0"
-        Dim drResult As DialogResult
         Ui.OnForm(Of frmMenu)(Sub(f)
                                   Assert.Equal({"(Version 1.0.1.0)", "Perth", "Alex"}, {f.lblVersion.Text, f.lblBranch.Text, f.lblSalesman.Text})
                                   Assert.True(g_tmrSyncDetect.Enabled)
                                   f.btnLogout.PerformClick()
                               End Sub)
-        Ui.Run(Sub()
-                   Using frm As New frmMenu
-                       drResult = frm.ShowDialog()
-                   End Using
-               End Sub)
-        Assert.Equal(DialogResult.Cancel, drResult)
+        Assert.Equal(DialogResult.Cancel, Ui.ShowDialog(Function() New frmMenu))
     End Sub
 
     <Fact>
@@ -116,11 +96,7 @@ Public Class ScreenTests
                                       f.dgAccount.CurrentRowIndex = 1
                                       f.btnSelect.PerformClick()
                                   End Sub)
-        Ui.Run(Sub()
-                   Using frm As New frmAccounts
-                       If frm.ShowDialog() = DialogResult.OK Then strAccountID = frm.AccountID
-                   End Using
-               End Sub)
+        Assert.Equal(DialogResult.OK, Ui.ShowDialog(Function() New frmAccounts, Sub(f) strAccountID = f.AccountID))
         Assert.Equal({"Please enter at least 3 digits for Code."}, Ui.Messages)
         Assert.Equal("11", strAccountID)
 
@@ -133,11 +109,7 @@ Public Class ScreenTests
                                    Assert.Equal("1", f.lblTotalRecord.Text)
                                    f.btnSelect.PerformClick()
                                End Sub)
-        Ui.Run(Sub()
-                   Using frm As New frmItems
-                       If frm.ShowDialog() = DialogResult.OK Then strItemCode = frm.ItemCode
-                   End Using
-               End Sub)
+        Assert.Equal(DialogResult.OK, Ui.ShowDialog(Function() New frmItems, Sub(f) strItemCode = f.ItemCode))
         Assert.Equal({"Please enter either Code or Description.", "Please enter at least 3 digits Description."}, Ui.Messages)
         Assert.Equal("ITEM2", strItemCode)
     End Sub
@@ -153,11 +125,7 @@ Public Class ScreenTests
                                             lstShown.Add(f.lblMessage.Text)
                                         Next
                                     End Sub)
-        Ui.Run(Sub()
-                   Using frm As New frmInputValue("Quantity:", "", True, True)
-                       If frm.ShowDialog() = DialogResult.OK Then objValue = frm.InputValue
-                   End Using
-               End Sub)
+        Assert.Equal(DialogResult.OK, Ui.ShowDialog(Function() New frmInputValue("Quantity:", "", True, True), Sub(f) objValue = f.InputValue))
         Assert.Equal({"Please enter a value. It cannot be empty!", "Please enter a numeric.", ""}, lstShown)
         Assert.Equal("12", objValue)
     End Sub

@@ -12,11 +12,7 @@ Public Class StartTests
         g_AppSettings.SoftwareUpdateDate = New Date(2000, 1, 1)
         Using server As New UpdateServer({1, 2, 3}, New Date(1999, 6, 1))
             g_AppSettings.SoftwareUpdateURL = server.Url
-            Ui.Run(Sub()
-                       Using frm As New frmSplash
-                           frm.ShowDialog()
-                       End Using
-                   End Sub)
+            Ui.ShowDialog(Function() New frmSplash)
         End Using
 
         Assert.Empty(Ui.Messages)
@@ -39,13 +35,7 @@ Public Class StartTests
             Using server As New UpdateServer(arrContent, dtServed)
                 g_AppSettings.SoftwareUpdateURL = server.Url
                 Ui.OnForm(Of frmSoftwareUpdate)(Sub(f) f.btnUpdate.PerformClick(), Function(f) f.btnUpdate.Visible)
-                Dim drResult As DialogResult
-                Ui.Run(Sub()
-                           Using frm As New frmSoftwareUpdate(True)
-                               drResult = frm.ShowDialog()
-                           End Using
-                       End Sub)
-                Assert.Equal(DialogResult.OK, drResult)
+                Assert.Equal(DialogResult.OK, Ui.ShowDialog(Function() New frmSoftwareUpdate(True)))
             End Using
 
             Assert.Equal(arrContent, File.ReadAllBytes(Path.Combine(strExeDir, "NewUpdate.cab")))
@@ -55,11 +45,7 @@ Public Class StartTests
             ' The next check finds the same file no newer and closes by itself.
             Using server As New UpdateServer(arrContent, dtServed)
                 g_AppSettings.SoftwareUpdateURL = server.Url
-                Ui.Run(Sub()
-                           Using frm As New frmSoftwareUpdate(True)
-                               frm.ShowDialog()
-                           End Using
-                       End Sub)
+                Ui.ShowDialog(Function() New frmSoftwareUpdate(True))
             End Using
             Assert.Empty(Ui.Messages)
         Finally

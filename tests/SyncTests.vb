@@ -15,11 +15,7 @@ Public Class SyncTests
         Ui.OnForm(Of frmMenu)(Sub(f) Directory.CreateDirectory(g_strDeviceIndicateSyncDir))
         Ui.OnForm(Of frmSync)(Sub(f) Assert.True(f.Visible))
         Ui.OnForm(Of frmMenu)(Sub(f) f.btnLogout.PerformClick(), Function(f) Not Directory.Exists(g_strDeviceIndicateSyncDir))
-        Ui.Run(Sub()
-                   Using frm As New frmMenu
-                       frm.ShowDialog()
-                   End Using
-               End Sub)
+        Ui.ShowDialog(Function() New frmMenu)
 
         Dim dtProducts As DataTable = clsDBProducts.GetProducts("ITEM", "")
         Assert.Equal({"Rivet, steel", "Washer"}, dtProducts.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Description"))))

@@ -111,6 +111,21 @@ Friend NotInheritable Class Ui
         If lstLeft.Count > 0 Then Throw New Exception("Not reached: a step on " & lstLeft(0).FormType.Name)
     End Sub
 
+    ''' <summary>
+    ''' Shows the screen that create makes, as its caller does, and returns how it was closed;
+    ''' closed reads the screen before it is disposed.
+    ''' </summary>
+    Friend Shared Function ShowDialog(Of T As Form)(ByVal create As Func(Of T), Optional ByVal closed As Action(Of T) = Nothing) As DialogResult
+        Dim drResult As DialogResult
+        Run(Sub()
+                Using frm As T = create()
+                    drResult = frm.ShowDialog()
+                    If closed IsNot Nothing Then closed(frm)
+                End Using
+            End Sub)
+        Return drResult
+    End Function
+
     Private Shared s_ctxUi As Threading.SynchronizationContext
 
     Private Shared Sub StartUiThread()
