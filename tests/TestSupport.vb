@@ -6,7 +6,7 @@
 ''' </summary>
 Friend Module Data
 
-    Friend Function UseNewDataFolder() As String
+    Friend Sub UseNewDataFolder()
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "pelvitor-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(strDir)
         g_strDatabaseDirectory = strDir
@@ -19,8 +19,7 @@ Friend Module Data
         For Each strSub As String In {g_strDeviceMasterListDir, g_strExportQuoteDir, g_strExportQuoteDetailsDir}
             Directory.CreateDirectory(strSub)
         Next
-        Return strDir
-    End Function
+    End Sub
 
     ''' <summary>
     ''' A database at the current version holding two products, two accounts, a branch and a
