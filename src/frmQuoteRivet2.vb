@@ -115,7 +115,13 @@ Public Class frmQuoteRivet2
         End If
         gridView.DataSource = m_dtQuoteDetail
         lblTotalRecord.Text = m_dtQuoteDetail.Rows.Count.ToString
+        ShowInvoiceTotal()
+    End Sub
 
+    ''' <summary>
+    ''' Shows the sum of the Amount of the lines in the grid.
+    ''' </summary>
+    Private Sub ShowInvoiceTotal()
         Dim decTotal As Decimal = 0
         For Each drLine As DataRow In m_dtQuoteDetail.Rows
             If Not IsDBNull(drLine("Amount")) Then decTotal += CDec(drLine("Amount"))
@@ -485,6 +491,7 @@ Public Class frmQuoteRivet2
             gridView.Refresh()
 
             lblTotalRecord.Text = m_dtQuoteDetail.Rows.Count.ToString
+            ShowInvoiceTotal()
         End If
     End Sub
 #End Region

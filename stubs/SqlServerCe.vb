@@ -2,7 +2,9 @@
 ' platform. Only the members the program calls are here, and they hand the work to SQLite through
 ' Mono.Data.Sqlite (Debian's libmono-sqlite4.0-cil). The few pieces of SQL Server Compact SQL that
 ' SQLite does not take as they are (DELETE without FROM, the default newid(), INFORMATION_SCHEMA)
-' are rewritten in Translate; all other SQL goes through unchanged.
+' are rewritten in Translate, which also gives the text columns of CREATE TABLE and ALTER TABLE
+' SQLite's COLLATE NOCASE, so that text compares without regard to case as in SQL Server Compact;
+' all other SQL goes through unchanged.
 
 Namespace Global.System.Data.SqlServerCe
 
@@ -176,7 +178,8 @@ Namespace Global.System.Data.SqlServerCe
 
         Friend Shared Function Translate(ByVal strSql As String) As String
             Dim arrRewrites As String(,) = {{"^\s*DELETE\s+(?!FROM\b)", "DELETE FROM "}, {"DEFAULT\s+newid\(\)", "DEFAULT (" & NewIdSql & ")"},
-                {"INFORMATION_SCHEMA\.TABLES", TablesSql}, {"INFORMATION_SCHEMA\.COLUMNS", ColumnsSql}, {"INFORMATION_SCHEMA\.INDEXES", IndexesSql}}
+                {"INFORMATION_SCHEMA\.TABLES", TablesSql}, {"INFORMATION_SCHEMA\.COLUMNS", ColumnsSql}, {"INFORMATION_SCHEMA\.INDEXES", IndexesSql},
+                {"(?<=^\s*(CREATE|ALTER)\s+TABLE\b.*(\]|\w)\s+)N(VARCHAR|CHAR|TEXT)\b(\s*\(\s*\d+\s*\))?", "$0 COLLATE NOCASE"}}
             For intRewrite As Integer = 0 To arrRewrites.GetUpperBound(0)
                 strSql = Text.RegularExpressions.Regex.Replace(strSql, arrRewrites(intRewrite, 0), arrRewrites(intRewrite, 1), Text.RegularExpressions.RegexOptions.IgnoreCase)
             Next

@@ -72,6 +72,7 @@ Public Class DataTests
         Exec("INSERT INTO tbUsers (ID, Name, Password, Disabled) VALUES (1, 'admin', 'x', 0)")
 
         Assert.Equal("Rivet gun", clsDBProducts.GetProductByItemCode("ITEM1").Rows(0)("Description"))
+        Assert.Equal("Rivet gun", clsDBProducts.GetProductByItemCode("item1").Rows(0)("Description"))
         Assert.Equal("ITEM2", clsDBProducts.GetProductByBarcode("9300002").Rows(0)("ItemCode"))
         Assert.Equal(0, clsDBProducts.GetProductByItemCode("9300002").Rows.Count)
         Assert.Equal(2, clsDBProducts.GetProducts("ITEM", "").Rows.Count)

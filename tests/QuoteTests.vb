@@ -155,7 +155,10 @@ Public Class QuoteTests
                                          Ui.Release(f.gridView)
                                          f.menuDelete.PerformClick()
                                      End Sub, Function(f) f.lblInvoiceTotal.Text = "$88.00")
-        Ui.OnForm(Of frmQuoteRivet2)(Sub(f) f.btnDone.PerformClick(), Function(f) f.lblTotalRecord.Text = "1")
+        Ui.OnForm(Of frmQuoteRivet2)(Sub(f)
+                                         Assert.Equal("$33.00", f.lblInvoiceTotal.Text)
+                                         f.btnDone.PerformClick()
+                                     End Sub, Function(f) f.lblTotalRecord.Text = "1")
         Ui.ShowDialog(Function() New frmQuoteRivet)
 
         Dim arrHeader As String() = ReadExport(g_strExportQuoteDir)
