@@ -270,10 +270,6 @@ Public Class frmQuote
 
         End Try
     End Sub
-    Private Sub gridView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridView.Click
-        '-- When user click into gridview, automatically hide the menu that user click and hold
-        ContextMenu1.Dispose()
-    End Sub
     Private Sub menuEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuEdit.Click
         '-- Get barcode at the current row
         Dim strBarcode As String = gridView(m_intCurrRowIndex, 2).ToString

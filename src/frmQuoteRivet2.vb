@@ -454,13 +454,6 @@ Public Class frmQuoteRivet2
 
     End Sub
 
-    Private Sub gridView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gridView.Click
-
-        ContextMenu1.Dispose()
-
-    End Sub
-
-
     Private Sub menuEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuEdit.Click
         ' Column indices follow the table style order: 0 RecordID, 1 QuoteRecordID, 2 AssetNo, 3
         ' ServiceCode, 4 ItemCode. Reordering the columns in the designer changes what these read.

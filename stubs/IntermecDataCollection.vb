@@ -1,6 +1,8 @@
 ' STAND-IN: Intermec.DataCollection, the handheld's barcode scanner (a device). Once ThreadedRead(True)
 ' is called, each line read on the program's standard input is one scan, raised as BarcodeRead on
-' the thread that created the reader (the UI thread).
+' the thread that created the reader (the UI thread), to the handlers of the active form only: each
+' screen detaches its handler on Deactivate, but under Mono a screen that opens a dialog with
+' ShowDialog gets no Deactivate, so its handler stays attached behind the dialog.
 Namespace Global.Intermec.DataCollection
 
     Public Delegate Sub BarcodeReadEventHandler(ByVal sender As Object, ByVal bre As BarcodeReadEventArgs)
@@ -67,7 +69,10 @@ Namespace Global.Intermec.DataCollection
         End Sub
 
         Private Sub RaiseBarcodeRead(ByVal objData As Object)
-            RaiseEvent BarcodeRead(Me, New BarcodeReadEventArgs(CStr(objData)))
+            If BarcodeReadEvent Is Nothing Then Return
+            For Each objHandler As BarcodeReadEventHandler In BarcodeReadEvent.GetInvocationList()
+                If objHandler.Target Is Form.ActiveForm Then objHandler(Me, New BarcodeReadEventArgs(CStr(objData)))
+            Next
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

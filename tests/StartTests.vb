@@ -61,7 +61,13 @@ Public Class StartTests
         Dim input As New ScanInput
         Console.SetIn(input)
         Ui.OnForm(Of frmQuoteRivet)(Sub(f) input.Scan("WO-SCAN-1"), Function(f) Form.ActiveForm Is f)
-        Ui.OnForm(Of frmQuoteRivet)(Sub(f) f.btnCancel.PerformClick(), Function(f) f.txtWorkOrderNo.Text = "WO-SCAN-1")
+        Ui.OnForm(Of frmQuoteRivet)(Sub(f) f.btnNext.PerformClick(), Function(f) f.txtWorkOrderNo.Text = "WO-SCAN-1")
+        Ui.OnForm(Of frmQuoteRivet2)(Sub(f) input.Scan("AS-1"), Function(f) Form.ActiveForm Is f)
+        Ui.OnForm(Of frmQuoteRivet2)(Sub(f) f.btnBack.PerformClick(), Function(f) f.txtAssetCode.Text & f.txtServiceCode.Text = "AS-1")
+        Ui.OnForm(Of frmQuoteRivet)(Sub(f)
+                                        Assert.Equal("WO-SCAN-1", f.txtWorkOrderNo.Text)
+                                        f.btnCancel.PerformClick()
+                                    End Sub)
         Ui.Run(Sub()
                    Using frm As New frmQuoteRivet
                        clsIntermec.EnableScanner()
