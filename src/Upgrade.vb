@@ -155,8 +155,8 @@ Public Class UpgradeField
         OrElse TypeOf Me.DefaultValue Is System.Single _
         OrElse TypeOf Me.DefaultValue Is System.Double _
         OrElse TypeOf Me.DefaultValue Is Decimal Then
-        'number specific
-        strResult &= " DEFAULT " & CStr(Me.DefaultValue)
+        'number specific, with a point for the decimals whatever the culture
+        strResult &= " DEFAULT " & Convert.ToString(Me.DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
       Else
         'Other types
         strResult &= " DEFAULT " & CStr(Me.DefaultValue)
@@ -232,8 +232,8 @@ Public Class UpgradeField
         OrElse TypeOf Me.DefaultValue Is System.Single _
         OrElse TypeOf Me.DefaultValue Is System.Double _
         OrElse TypeOf Me.DefaultValue Is Decimal Then
-        'number specific
-        strResult &= " DEFAULT " & CStr(Me.DefaultValue)
+        'number specific, with a point for the decimals whatever the culture
+        strResult &= " DEFAULT " & Convert.ToString(Me.DefaultValue, System.Globalization.CultureInfo.InvariantCulture)
       Else
         'Other types
         strResult &= " DEFAULT " & CStr(Me.DefaultValue)
@@ -254,7 +254,7 @@ Public Class UpgradeField
   ''' <summary>
   ''' drColDef must hold the columns datatype, size, scale, precision, is_nullable, is_identity
   ''' and is_primary_key. The type must equal the enum name in lower case, e.g. NVarChar matches
-  ''' "nvarchar".
+  ''' "nvarchar"; Variant matches "sql_variant".
   ''' </summary>
   Friend Function CompareColumn(ByVal drColDef As DataRow) As Boolean
     'Returns False if the column is different from its definition
@@ -262,7 +262,7 @@ Public Class UpgradeField
     If Me.FieldType = SqlDbType.Variant And CType(drColDef("datatype"), String) <> "sql_variant" Then
       'If there is a datatype mismatch, returns False
       Return False
-    ElseIf CType(drColDef("datatype"), String) <> Me.FieldType.ToString.ToLower Then
+    ElseIf Me.FieldType <> SqlDbType.Variant And CType(drColDef("datatype"), String) <> Me.FieldType.ToString.ToLower Then
       'If there is a datatype mismatch, returns False
       Return False
     Else

@@ -80,12 +80,13 @@ Public Class frmLogin
     Private Sub pbSetting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbSetting.Click
         Using objAdm As New frmAdminPass()
             If objAdm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim objSetting As New frmSettings
-                If objSetting.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ' Reload only after settings were saved, since the branch may have changed.
-                    LoadBranches()
-                    LoadSalesman()
-                End If
+                Using objSetting As New frmSettings
+                    If objSetting.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ' Reload only after settings were saved, since the branch may have changed.
+                        LoadBranches()
+                        LoadSalesman()
+                    End If
+                End Using
             End If
         End Using
     End Sub

@@ -59,6 +59,21 @@ Public Class frmQuote
 #End Region
 #Region "Functions"
     Private Sub ProcessBarcode(ByVal strBarcode As String)
+        ' The quote row is created on the first item, entered or scanned, taking the account and
+        ' work order at that moment; it needs an account. Later account changes are not written
+        ' back, but work order changes are (below).
+        If m_guidQuoteRecID = Guid.Empty Then
+            If cboAccountName.SelectedIndex <= 0 Then
+                MessageBox.Show("Please select Account Name.", "Warning")
+                Exit Sub
+            End If
+            m_strWorkOrderNo = txtWorkOrderNo.Text.Trim
+            m_guidQuoteRecID = clsDBQuotes.InsertQuote(g_intBranchID, CInt(cboAccountName.SelectedValue), g_strDefaultLocation, g_intSalesmanID, m_strWorkOrderNo, "", Date.UtcNow, False, False)
+        End If
+        If m_strWorkOrderNo <> txtWorkOrderNo.Text.Trim Then
+            m_strWorkOrderNo = txtWorkOrderNo.Text.Trim
+            clsDBQuotes.UpdateQuoteWorkOrder(m_guidQuoteRecID, m_strWorkOrderNo)
+        End If
         Using frm As New frmQuoteAddQty(m_guidQuoteRecID, strBarcode)
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' The dialog may create or keep the quote. Take its ID so later lines attach to
@@ -100,6 +115,7 @@ Public Class frmQuote
                 Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString & ".csv")
                 clsMethods.CreateCSVFile(strContent.ToString, strCSVFile, False)
             Catch ex As Exception
+                Throw
             End Try
         End If
     End Sub
@@ -111,7 +127,7 @@ Public Class frmQuote
                 Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString & ".csv")
                 clsMethods.CreateCSVFile(strContent.ToString, strCSVFile, False)
             Catch ex As Exception
-
+                Throw
             End Try
         End If
 
@@ -160,17 +176,6 @@ Public Class frmQuote
     End Sub
     Private Sub btnEnterItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnterItem.Click
 
-        ' The quote row is created on the first item entry, taking the account and work order at
-        ' that moment. Later account changes are not written back, but work order changes are
-        ' (below).
-        If m_guidQuoteRecID = Guid.Empty Then
-            m_strWorkOrderNo = txtWorkOrderNo.Text.Trim
-            m_guidQuoteRecID = clsDBQuotes.InsertQuote(g_intBranchID, CInt(cboAccountName.SelectedValue), g_strDefaultLocation, g_intSalesmanID, m_strWorkOrderNo, "", Date.UtcNow, False, False)
-        End If
-        If m_strWorkOrderNo <> txtWorkOrderNo.Text.Trim Then
-            m_strWorkOrderNo = txtWorkOrderNo.Text.Trim
-            clsDBQuotes.UpdateQuoteWorkOrder(m_guidQuoteRecID, m_strWorkOrderNo)
-        End If
         '-- Process default: empty barcode
         ProcessBarcode("")
     End Sub
@@ -196,8 +201,14 @@ Public Class frmQuote
             ' A quote with lines is exported. A quote created but left with no lines is deleted.
             ' If no quote was created, nothing is written.
             If m_guidQuoteRecID <> Guid.Empty And m_dtQuoteDetail.Rows.Count > 0 Then
-                ExportQuote()
-                ExportQuoteDetails()
+                Try
+                    ExportQuote()
+                    ExportQuoteDetails()
+                Catch ex As Exception
+                    ' The quote stays open, so Done can be pressed again once the files can be written.
+                    MessageBox.Show(ex.Message, "Error")
+                    Exit Sub
+                End Try
             ElseIf m_guidQuoteRecID <> Guid.Empty Then
                 clsDBQuotes.DeleteQuote(m_guidQuoteRecID)
             End If

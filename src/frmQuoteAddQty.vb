@@ -60,9 +60,11 @@ Public Class frmQuoteAddQty
             ' UI thread.
             Application.DoEvents()
 
-            ' This is cleared before the lookup, so a code that isn't found leaves Accept refusing
-            ' to save.
+            ' These are cleared before the lookup, so a code that isn't found leaves Accept refusing
+            ' to save, and an item with no line of its own is inserted rather than written over the
+            ' line of the item looked up before.
             m_blnFoundItem = False
+            m_guidCurrRecID = Guid.Empty
 
             ' The value is tried as an item code first and as a barcode only if that finds
             ' nothing. Only the first matching row is used.
@@ -211,7 +213,11 @@ Public Class frmQuoteAddQty
             Exit Sub
         End If
 
-        Dim intQty As Integer = txtQty.Text
+        Dim intQty As Integer
+        If Not Integer.TryParse(txtQty.Text.Trim, intQty) Then
+            MessageBox.Show("Please enter a valid Qty.")
+            Exit Sub
+        End If
 
         ' Guid.Empty means no line is known yet, so this inserts. The new ID is stored, so a
         ' second Accept on the same form updates that line.

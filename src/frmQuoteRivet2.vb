@@ -146,6 +146,7 @@ Public Class frmQuoteRivet2
                 Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString() & ".csv")
                 clsMethods.CreateCSVFile(strCSVData.ToString, strExportFilePath, False)
             Catch ex As Exception
+                Throw
             End Try
         End If
 
@@ -160,6 +161,7 @@ Public Class frmQuoteRivet2
                 Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString() & ".csv")
                 clsMethods.CreateCSVFile(strCSVData.ToString, strExportFilePath, False)
             Catch ex As Exception
+                Throw
             End Try
         End If
 
@@ -361,8 +363,14 @@ Public Class frmQuoteRivet2
         ' Export happens only when a quote exists and has at least one line. Otherwise Done just
         ' closes the form.
         If m_guidQuoteRecID <> Guid.Empty And m_dtQuoteDetail.Rows.Count > 0 Then
-            ExportQuote()
-            ExportQuoteDetails()
+            Try
+                ExportQuote()
+                ExportQuoteDetails()
+            Catch ex As Exception
+                ' The quote stays open, so Done can be pressed again once the files can be written.
+                MessageBox.Show(ex.Message, "Error")
+                Exit Sub
+            End Try
         End If
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -264,18 +264,25 @@ Public Class frmSoftwareUpdate
 
 
     Public Sub OnDataRead(ByVal res As IAsyncResult)
-        Dim read As Integer = m_resp.GetResponseStream.EndRead(res)
-        m_fs.Write(dataBuffer, 0, read)
-        pbVal += read
-        pbProgress.Invoke(New EventHandler(AddressOf UpdateProgressValue))
+        Try
+            Dim read As Integer = m_resp.GetResponseStream.EndRead(res)
+            m_fs.Write(dataBuffer, 0, read)
+            pbVal += read
+            pbProgress.Invoke(New EventHandler(AddressOf UpdateProgressValue))
 
-        If read > 0 Then
-            m_resp.GetResponseStream.BeginRead(dataBuffer, 0, DataBlockSize, AddressOf OnDataRead, Me)
-        Else
+            If read > 0 Then
+                m_resp.GetResponseStream.BeginRead(dataBuffer, 0, DataBlockSize, AddressOf OnDataRead, Me)
+            Else
+                m_fs.Close()
+                m_fs = Nothing
+                Me.Invoke(New EventHandler(AddressOf AllDone))
+            End If
+        Catch ex As IOException
+            ' A download broken off is closed and not run.
             m_fs.Close()
             m_fs = Nothing
-            Me.Invoke(New EventHandler(AddressOf AllDone))
-        End If
+            MessageBox.Show(ex.Message, "Error")
+        End Try
     End Sub
 
     Private Sub frmSoftwareUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load

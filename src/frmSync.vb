@@ -60,7 +60,7 @@ Public Class frmSync
                             Dim oCmd As System.Data.SqlServerCe.SqlCeCommand = writeConn.CreateCommand()
                             ' All rows go into one transaction, but the table was cleared earlier
                             ' on another connection, so a rollback does not restore the old rows.
-                            insertStrCmd = writeConn.BeginTransaction(IsolationLevel.Snapshot)
+                            insertStrCmd = writeConn.BeginTransaction(IsolationLevel.ReadCommitted)
                             oCmd.Connection = writeConn
                             ' TableDirect takes a bare table name as CommandText; the updatable
                             ' result set inserts without SQL text.
@@ -108,6 +108,7 @@ Public Class frmSync
                                 Catch ex2 As Exception
 
                                 End Try
+                                Throw
                             End Try
                             'Close the connection when done!
                             writeConn.Close()
@@ -115,6 +116,8 @@ Public Class frmSync
                     Catch ex As Exception
                         'not going to throw a new exception on this!
                         MessageBox.Show(ex.Message)
+                        ' The file is kept, so the next sync loads the table again.
+                        Exit Sub
                     End Try
                 End If
             End Using
@@ -124,7 +127,7 @@ Public Class frmSync
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

@@ -112,6 +112,8 @@ Module mdlSQLCE
             strSQL = "SELECT * FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = '" & Replace(strTableName, "'", "''") & "'"
 
             ds = SQLCEReturnDataSet(strSQL)
+            ' A failed query has shown its message and gives Nothing: the table is not counted.
+            If ds Is Nothing Then Return False
 
             intCounter = ds.Tables(0).Rows.Count
 
@@ -154,7 +156,7 @@ Module mdlSQLCE
         Dim strDrop As String, strSQL As String
 
         Try
-            If File.Exists(g_strDatabaseFile) And SQLCECheckTableExists(strTable, g_strConnectionString) Then
+            If File.Exists(g_strDatabaseFile) AndAlso SQLCECheckTableExists(strTable, g_strConnectionString) Then
                 If SQLCECheckTableExists(strTable, g_strConnectionString) = True Then
 
                     Using cn As New SqlCeConnection(g_strConnectionString)
@@ -254,13 +256,14 @@ Module mdlSQLCE
         Try
             Dim da As SqlCeDataAdapter
             Dim dst As New DataSet
-            Dim cn As New SqlCeConnection(g_strConnectionStringCE)
-            cn.Open()
-            da = New SqlCeDataAdapter(strSQL, cn)
-            da.Fill(dst)
+            Using cn As New SqlCeConnection(g_strConnectionStringCE)
+                cn.Open()
+                da = New SqlCeDataAdapter(strSQL, cn)
+                da.Fill(dst)
 
-            cn.Close()
-            cn.Dispose()
+                cn.Close()
+                cn.Dispose()
+            End Using
             ds = dst
 
         Catch Ex As Exception
@@ -273,17 +276,14 @@ Module mdlSQLCE
     Public Function SQLCEReturnResultSet(ByVal strSql As String) As SqlCeResultSet
         Dim rs As SqlCeResultSet
         Try
-            Using cn As New SqlCeConnection(g_strConnectionStringCE)
-                cn.Open()
+            ' The result set reads and writes through its connection, so that stays open for it.
+            Dim cn As New SqlCeConnection(g_strConnectionStringCE)
+            cn.Open()
 
-                Using com As SqlCeCommand = cn.CreateCommand()
-                    com.CommandText = strSql
-                    rs = com.ExecuteResultSet(ResultSetOptions.Scrollable Or ResultSetOptions.Updatable)
-                End Using
+            Dim com As SqlCeCommand = cn.CreateCommand()
+            com.CommandText = strSql
+            rs = com.ExecuteResultSet(ResultSetOptions.Scrollable Or ResultSetOptions.Updatable)
 
-                cn.Close()
-                cn.Dispose()
-            End Using
             Return rs
 
         Catch ex As Exception
@@ -320,7 +320,7 @@ Module mdlSQLCE
 
 
         Catch ex As Exception
-            ShowErrors(ex)
+            If TypeOf ex Is SqlCeException Then ShowErrors(ex) Else MessageBox.Show(ex.Message)
         Finally
             ' Always call Close when done reading.
             If dr IsNot Nothing Then dr.Close()

@@ -68,8 +68,8 @@ Public Module mdlUpgrade
     Private Sub ApplyUpgradeUpgrade(ByVal scConnection As SqlCeConnection, ByVal uvVersion As UpgradeVersion)
         Dim dtTable As DataTable
         Dim drResults() As DataRow, uf As UpgradeField
-        ' The table list is read once, so a table created by an earlier entry of this same version
-        ' still counts as missing.
+        ' The table list is read once; a table created by an earlier entry of this same version is
+        ' added to it, so a later entry for that table adds its fields.
         Dim lstTables As List(Of String) = GetListOfTables(scConnection)
 
         For Each uvUpgrade As UpgradeEntryVersion In uvVersion.Upgrades
@@ -96,6 +96,7 @@ Public Module mdlUpgrade
                     Next
                 Else
                     AddTable(scConnection, utTable)
+                    lstTables.Add(utTable.TableName)
                 End If
                 ' Records run after the fields for both new and existing tables, so any column
                 ' they name has already been created.

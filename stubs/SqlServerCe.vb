@@ -86,9 +86,13 @@ Namespace Global.System.Data.SqlServerCe
         End Function
 
         ''' <summary>
-        ''' SQLite has one isolation, serializable, which serves every level asked for.
+        ''' SQLite has one isolation, serializable, which serves each of the three levels SQL Server
+        ''' Compact takes; the others it refuses, as SQL Server Compact does.
         ''' </summary>
         Public Function BeginTransaction(ByVal isolationLevel As IsolationLevel) As SqlCeTransaction
+            If Not {IsolationLevel.ReadCommitted, IsolationLevel.RepeatableRead, IsolationLevel.Serializable}.Contains(isolationLevel) Then
+                Throw New ArgumentException("Isolation level " & isolationLevel.ToString() & " is not supported.")
+            End If
             Return BeginTransaction()
         End Function
 

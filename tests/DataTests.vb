@@ -37,6 +37,27 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub UpgradeField_VariantColumnMatchesAndAFractionalDefaultKeepsItsPoint()
+        Dim dtColumns As New DataTable
+        For Each strColumn As String In {"datatype", "size", "scale", "precision", "is_nullable", "is_identity", "is_primary_key"}
+            dtColumns.Columns.Add(strColumn)
+        Next
+        Dim ufVariant As New UpgradeField("Value", SqlDbType.Variant, IsNullable:=True)
+        Assert.True(ufVariant.CompareColumn(dtColumns.Rows.Add("sql_variant", 0, 0, 0, "YES", False, False)))
+        Assert.False(ufVariant.CompareColumn(dtColumns.Rows.Add("int", 0, 0, 0, "YES", False, False)))
+
+        Dim ciBefore As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim ufPrice As New UpgradeField("Price", SqlDbType.Decimal, 18, 2, DefaultValue:=1.5D)
+            Assert.EndsWith(" DEFAULT 1.5", ufPrice.GetCreateTableColumnDefinition())
+            Assert.EndsWith(" DEFAULT 1.5", ufPrice.GetAlterTableColumnDefinition())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ciBefore
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Quote_LinesInsertReadWithAmountUpdateAndDelete()
         UseNewDatabase()
         Dim guidQuote As Guid = clsDBQuotes.InsertQuote(3, 11, "Shop", 7, "WO-9", "6I05000", Date.UtcNow, False, True)
@@ -107,8 +128,10 @@ Public Class DataTests
                    Assert.Equal(0, mdlSQLCE.SQLCEReturnDataSet("SELECT * FROM tbProducts").Tables(0).Rows.Count)
                    mdlSQLCE.SQLCEDropTable("tbAccounts", g_strConnectionStringCE)
                    Assert.False(mdlSQLCE.SQLCECheckTableExists("tbAccounts", g_strConnectionStringCE))
+                   File.Delete(g_strDatabaseFile)
+                   Assert.False(mdlSQLCE.SQLCECheckTableExists("tbUsers", g_strConnectionStringCE))
                End Sub)
-        Assert.Empty(Ui.Messages)
+        Assert.StartsWith("The database file cannot be found.", Ui.Messages.Single())
     End Sub
 
 End Class

@@ -38,13 +38,29 @@ Public Class QuoteTests
                                End Sub)
         EnterItem("ITEM1", "2")
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.lblTotalRecord.Text = "1")
+        ' An item that has a line, then one that has none: Accept adds the second one's line.
+        Ui.OnForm(Of frmQuoteAddQty)(Sub(f)
+                                         f.txtItemCode.Text = "ITEM1"
+                                         f.btnSearch.PerformClick()
+                                         Assert.Equal("Update", f.btnAccept.Text)
+                                     End Sub)
         EnterItem("9300002", "3")
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.lblTotalRecord.Text = "2")
         EnterItem("ITEM1", "5", "Update")
-        Ui.OnForm(Of frmQuote)(Sub(f) f.btnDone.PerformClick(), Function(f) CStr(f.gridView(0, 4)) = "5")
+        ' Done with no folder to export to says so and keeps the quote open.
+        Ui.OnForm(Of frmQuote)(Sub(f)
+                                   Directory.Delete(g_strExportQuoteDir)
+                                   f.btnDone.PerformClick()
+                               End Sub, Function(f) CStr(f.gridView(0, 4)) = "5")
+        Ui.OnForm(Of frmQuote)(Sub(f)
+                                   Directory.CreateDirectory(g_strExportQuoteDir)
+                                   f.btnDone.PerformClick()
+                               End Sub, Function(f) Ui.Messages.Count = 2)
         Ui.ShowDialog(Function() New frmQuote)
 
-        Assert.Equal({"Are you sure?"}, Ui.Messages)
+        Assert.Equal("Are you sure?", Ui.Messages(0))
+        Assert.StartsWith("Could not find a part of the path", Ui.Messages(1))
+        Assert.Equal(3, Ui.Messages.Count)
         Dim arrHeader As String() = ReadExport(g_strExportQuoteDir)
         Assert.StartsWith("""RecordID"",""BranchID"",""AccountID""", arrHeader(0))
         Assert.Contains(",""3"",""11"",", arrHeader(1))
@@ -59,7 +75,10 @@ Public Class QuoteTests
     Public Sub Quote_LongPressOnALine_EditsAndDeletesIt()
         UseNewDatabase()
         Dim guidQuote As Guid
-        Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.cboAccountName.Items.Count = 2)
+        Ui.OnForm(Of frmQuote)(Sub(f)
+                                   f.cboAccountName.SelectedIndex = 1
+                                   f.btnEnterItem.PerformClick()
+                               End Sub, Function(f) f.cboAccountName.Items.Count = 2)
         EnterItem("ITEM1", "2")
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.lblTotalRecord.Text = "1")
         EnterItem("ITEM2", "4")
@@ -97,7 +116,10 @@ Public Class QuoteTests
     <Fact>
     Public Sub Quote_DoneWithoutLines_DeletesTheQuote()
         UseNewDatabase()
-        Ui.OnForm(Of frmQuote)(Sub(f) f.btnEnterItem.PerformClick(), Function(f) f.cboAccountName.Items.Count = 2)
+        Ui.OnForm(Of frmQuote)(Sub(f)
+                                   f.cboAccountName.SelectedIndex = 1
+                                   f.btnEnterItem.PerformClick()
+                               End Sub, Function(f) f.cboAccountName.Items.Count = 2)
         Ui.OnForm(Of frmQuoteAddQty)(Sub(f) f.btnCancel.PerformClick())
         Ui.OnForm(Of frmQuote)(Sub(f) f.btnDone.PerformClick())
         Ui.ShowDialog(Function() New frmQuote)
@@ -107,18 +129,22 @@ Public Class QuoteTests
     End Sub
 
     <Fact>
-    Public Sub QuoteAddQty_AcceptWithoutAFoundItem_IsRefused()
+    Public Sub QuoteAddQty_AcceptWithoutAFoundItemOrAQty_IsRefused()
         UseNewDatabase()
         Ui.OnForm(Of frmQuoteAddQty)(Sub(f)
                                          f.txtItemCode.Text = "NOPE"
                                          f.btnSearch.PerformClick()
                                          f.btnAccept.PerformClick()
                                          Assert.Equal("No Record", f.lblItemDesc.Text)
+                                         f.txtItemCode.Text = "ITEM1"
+                                         f.btnSearch.PerformClick()
+                                         f.txtQty.Text = ""
+                                         f.btnAccept.PerformClick()
                                          f.btnCancel.PerformClick()
                                      End Sub)
         Ui.ShowDialog(Function() New frmQuoteAddQty(Guid.Empty, ""))
 
-        Assert.Equal({"Item Not Found!!!"}, Ui.Messages)
+        Assert.Equal({"Item Not Found!!!", "Please enter a valid Qty."}, Ui.Messages)
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM tbQuoteDetails"))
     End Sub
 
@@ -161,10 +187,16 @@ Public Class QuoteTests
                                      End Sub, Function(f) f.lblInvoiceTotal.Text = "$88.00")
         Ui.OnForm(Of frmQuoteRivet2)(Sub(f)
                                          Assert.Equal("$33.00", f.lblInvoiceTotal.Text)
+                                         Directory.Delete(g_strExportQuoteDetailsDir)
                                          f.btnDone.PerformClick()
                                      End Sub, Function(f) f.lblTotalRecord.Text = "1")
+        Ui.OnForm(Of frmQuoteRivet2)(Sub(f)
+                                         Directory.CreateDirectory(g_strExportQuoteDetailsDir)
+                                         f.btnDone.PerformClick()
+                                     End Sub, Function(f) Ui.Messages.Count = 2)
         Ui.ShowDialog(Function() New frmQuoteRivet)
 
+        Assert.StartsWith("Could not find a part of the path", Ui.Messages(1))
         Dim arrHeader As String() = ReadExport(g_strExportQuoteDir)
         Assert.Contains(",""3"",""5690"",""SHOP"",""7"",""WO-R1"",""6I05000"",", arrHeader(1).ToUpper())
         Assert.EndsWith(",""True"" ", arrHeader(1))

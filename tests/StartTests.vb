@@ -55,7 +55,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub Scan_FillsTheWorkOrderOfTheRivetQuoteScreen()
+    Public Sub Scan_FillsTheRivetQuoteScreenAndStartsAQuote()
         UseNewDatabase()
         g_strDevice = "Intermec"
         Dim input As New ScanInput
@@ -74,6 +74,17 @@ Public Class StartTests
                        frm.ShowDialog()
                    End Using
                End Sub)
+        ' On the quote screen a scan asks for the account first, then starts the quote with its item.
+        Ui.OnForm(Of frmQuote)(Sub(f) input.Scan("ITEM1"), Function(f) Form.ActiveForm Is f AndAlso f.cboAccountName.Items.Count = 2)
+        Ui.OnForm(Of frmQuote)(Sub(f)
+                                   f.cboAccountName.SelectedIndex = 1
+                                   input.Scan("ITEM1")
+                               End Sub, Function(f) Ui.Messages.Count = 1)
+        Ui.OnForm(Of frmQuoteAddQty)(Sub(f) f.btnAccept.PerformClick(), Function(f) f.lblItemDesc.Text = "Rivet gun")
+        Ui.OnForm(Of frmQuote)(Sub(f) f.btnBack.PerformClick(), Function(f) f.lblTotalRecord.Text = "1")
+        Ui.ShowDialog(Function() New frmQuote)
+        Assert.Equal({"Please select Account Name."}, Ui.Messages)
+        Assert.Equal(11, CInt(Scalar("SELECT q.AccountID FROM tbQuotes q JOIN tbQuoteDetails d ON d.QuoteRecordID = q.RecordID")))
         clsIntermec.DisposeScanner()
         g_strDevice = "Motorola"
     End Sub
