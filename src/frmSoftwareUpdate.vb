@@ -277,7 +277,7 @@ Public Class frmSoftwareUpdate
                 m_fs = Nothing
                 Me.Invoke(New EventHandler(AddressOf AllDone))
             End If
-        Catch ex As IOException
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is WebException
             ' A download broken off is closed and not run.
             m_fs.Close()
             m_fs = Nothing

@@ -42,6 +42,16 @@ Public Class StartTests
             Assert.Equal(dtServed, g_AppSettings.SoftwareUpdateDate.ToUniversalTime())
             Assert.Equal(dtServed, clsSettings.LoadSettings().SoftwareUpdateDate.ToUniversalTime())
 
+            ' A download broken off is reported and neither run nor dated.
+            Using server As New BrokenUpdateServer(dtServed.AddDays(1))
+                g_AppSettings.SoftwareUpdateURL = server.Url
+                Ui.OnForm(Of frmSoftwareUpdate)(Sub(f) f.btnUpdate.PerformClick(), Function(f) f.btnUpdate.Visible)
+                Ui.OnForm(Of frmSoftwareUpdate)(Sub(f) f.btnCancel.PerformClick(), Function(f) Ui.Messages.Count = 1)
+                Assert.Equal(DialogResult.Cancel, Ui.ShowDialog(Function() New frmSoftwareUpdate(True)))
+            End Using
+            Assert.StartsWith("Unable to read data", Ui.Messages.Single())
+            Assert.Equal(dtServed, g_AppSettings.SoftwareUpdateDate.ToUniversalTime())
+
             ' The next check finds the same file no newer and closes by itself.
             Using server As New UpdateServer(arrContent, dtServed)
                 g_AppSettings.SoftwareUpdateURL = server.Url

@@ -270,3 +270,43 @@ Friend NotInheritable Class ScanInput
         Return m_queLines.Take()
     End Function
 End Class
+
+''' <summary>
+''' An update server whose download breaks off: each answer has the headers and a third of the file,
+''' then the connection is reset.
+''' </summary>
+Friend NotInheritable Class BrokenUpdateServer
+    Implements IDisposable
+
+    Private ReadOnly m_listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+    Friend ReadOnly Url As String
+
+    Friend Sub New(ByVal dtLastModified As Date)
+        m_listener.Start()
+        Url = "http://127.0.0.1:" & DirectCast(m_listener.LocalEndpoint, Net.IPEndPoint).Port & "/Setup.CAB"
+        Dim thr As New Threading.Thread(Sub()
+                                            Try
+                                                Do
+                                                    Using client As Net.Sockets.TcpClient = m_listener.AcceptTcpClient()
+                                                        Dim stream As Net.Sockets.NetworkStream = client.GetStream()
+                                                        stream.Read(New Byte(65535) {}, 0, 65536)
+                                                        Dim arrHeader As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 300000" & vbCrLf &
+                                                            "Last-Modified: " & dtLastModified.ToUniversalTime().ToString("R") & vbCrLf & vbCrLf)
+                                                        stream.Write(arrHeader, 0, arrHeader.Length)
+                                                        stream.Write(New Byte(99999) {}, 0, 100000)
+                                                        Threading.Thread.Sleep(200)
+                                                        client.Client.LingerState = New Net.Sockets.LingerOption(True, 0)
+                                                        client.Client.Close()
+                                                    End Using
+                                                Loop
+                                            Catch ex As Exception When TypeOf ex Is Net.Sockets.SocketException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is IOException
+                                            End Try
+                                        End Sub)
+        thr.IsBackground = True
+        thr.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_listener.Stop()
+    End Sub
+End Class
