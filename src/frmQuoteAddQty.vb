@@ -23,7 +23,7 @@ Public Class frmQuoteAddQty
             BarcodeData = bre.strDataBuffer
             ' BeginInvoke queues ProcessBarcode on the form's UI thread, which owns the controls
             ' it changes, and returns without waiting for the lookup.
-            Me.BeginInvoke(New DelefateProcessBarcode(AddressOf ProcessBarcode), BarcodeData)
+            Me.BeginInvoke(New ProcessBarcodeDelegate(AddressOf ProcessBarcode), BarcodeData)
         Catch ex As Exception
             MsgBox("ScannerRead() : " & ex.ToString)
         End Try
@@ -48,7 +48,7 @@ Public Class frmQuoteAddQty
         End Select
     End Sub
 
-    Private Delegate Sub DelefateProcessBarcode(ByVal strBarcode As String)
+    Private Delegate Sub ProcessBarcodeDelegate(ByVal strBarcode As String)
     Private Sub ProcessBarcode(ByVal strBarcode As String)
         Try
             btnAccept.Text = "Accept"
@@ -265,7 +265,7 @@ Public Class frmQuoteAddQty
             If m_strItemCode.Trim.Length > 0 Then
                 ' The lookup is queued rather than called, so it runs after this Tick handler
                 ' returns.
-                Me.BeginInvoke(New DelefateProcessBarcode(AddressOf ProcessBarcode), m_strItemCode)
+                Me.BeginInvoke(New ProcessBarcodeDelegate(AddressOf ProcessBarcode), m_strItemCode)
             End If
 
         Catch ex As Exception

@@ -12,12 +12,12 @@ Public Class frmQuoteRivet
     End Sub
 
     Private Sub IntermecScanner_BarcodeRead(ByVal sender As Object, ByVal bre As Intermec.DataCollection.BarcodeReadEventArgs)
-        Dim strTemp As String = ""
+        Dim strBarcode As String = ""
 
         Try
-            strTemp = bre.strDataBuffer
+            strBarcode = bre.strDataBuffer
 
-            ProcessBarcode(strTemp)
+            ProcessBarcode(strBarcode)
 
         Catch ex As Exception
             MsgBox("ScannerRead() : " & ex.ToString)

@@ -9,7 +9,7 @@ Public Class frmSync
         ' The file name without its extension is the table name, e.g. "Items.csv" fills table
         ' "Items".
         Dim strTableName As String = objFileinfo.Name.Replace(objFileinfo.Extension, "")
-        Dim insertStrCmd As System.Data.SqlServerCe.SqlCeTransaction
+        Dim insertTransaction As System.Data.SqlServerCe.SqlCeTransaction
         Dim strRecordID As String = ""
         Dim dtmStartTime As DateTime = Now()
 
@@ -60,13 +60,13 @@ Public Class frmSync
                             Dim oCmd As System.Data.SqlServerCe.SqlCeCommand = writeConn.CreateCommand()
                             ' All rows go into one transaction, but the table was cleared earlier
                             ' on another connection, so a rollback does not restore the old rows.
-                            insertStrCmd = writeConn.BeginTransaction(IsolationLevel.ReadCommitted)
+                            insertTransaction = writeConn.BeginTransaction(IsolationLevel.ReadCommitted)
                             oCmd.Connection = writeConn
                             ' TableDirect takes a bare table name as CommandText; the updatable
                             ' result set inserts without SQL text.
                             oCmd.CommandType = CommandType.TableDirect
                             oCmd.CommandText = strTableName
-                            oCmd.Transaction = insertStrCmd
+                            oCmd.Transaction = insertTransaction
 
                             Using orstData As System.Data.SqlServerCe.SqlCeResultSet = oCmd.ExecuteResultSet(System.Data.SqlServerCe.ResultSetOptions.Updatable)
                                 Dim m As Integer
@@ -101,10 +101,10 @@ Public Class frmSync
                                 Next
                             End Using
                             Try
-                                insertStrCmd.Commit()
+                                insertTransaction.Commit()
                             Catch ex As Exception
                                 Try
-                                    insertStrCmd.Rollback()
+                                    insertTransaction.Rollback()
                                 Catch ex2 As Exception
 
                                 End Try

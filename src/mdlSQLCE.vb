@@ -74,7 +74,7 @@ Module mdlSQLCE
     ''' The database is created from the connection string. strNameAndPath is only used to skip
     ''' creation when that file already exists.
     ''' </summary>
-    Public Sub SQLCECreateDatabase(ByVal strPath As String, ByVal strNameAndPath As String, ByVal g_strConnectionString As String)
+    Public Sub SQLCECreateDatabase(ByVal strPath As String, ByVal strNameAndPath As String, ByVal strConnectionString As String)
         Dim sqlCeEng As SqlCeEngine = Nothing
 
         Try
@@ -82,7 +82,7 @@ Module mdlSQLCE
             Else
                 ' The folder is created first so the engine has somewhere to write the file.
                 Directory.CreateDirectory(strPath)
-                sqlCeEng = New SqlCeEngine(g_strConnectionString)
+                sqlCeEng = New SqlCeEngine(strConnectionString)
                 sqlCeEng.CreateDatabase()
 
             End If
@@ -99,7 +99,7 @@ Module mdlSQLCE
     ''' Returns True only when exactly one row matches the name. The query runs on
     ''' g_strConnectionStringCE through SQLCEReturnDataSet.
     ''' </summary>
-    Public Function SQLCECheckTableExists(ByVal strTableName As String, ByVal g_strConnectionString As String) As Boolean
+    Public Function SQLCECheckTableExists(ByVal strTableName As String, ByVal strConnectionString As String) As Boolean
         Dim intCounter As Integer
         Dim strSQL As String
         Dim ds As New DataSet
@@ -132,13 +132,13 @@ Module mdlSQLCE
     ''' <summary>
     ''' Removes every row but keeps the table.
     ''' </summary>
-    Public Sub SQLCEDeleteTableRecords(ByVal strTableName As String, ByVal g_strConnectionString As String)
-        Dim cn As New SqlCeConnection(g_strConnectionString)
+    Public Sub SQLCEDeleteTableRecords(ByVal strTableName As String, ByVal strConnectionString As String)
+        Dim cn As New SqlCeConnection(strConnectionString)
         Dim strSQLStmt As String
 
         Try
             strSQLStmt = "DELETE " & strTableName
-            SQLCEExecuteSQLStatement(strSQLStmt, g_strConnectionString)
+            SQLCEExecuteSQLStatement(strSQLStmt, strConnectionString)
 
         Catch Ex As SqlCeException
             MessageBox.Show(Ex.Message)
@@ -152,14 +152,14 @@ Module mdlSQLCE
     ''' Drops the table only when the file exists and the table is listed. A missing table is not
     ''' treated as an error.
     ''' </summary>
-    Public Sub SQLCEDropTable(ByVal strTable As String, ByVal g_strConnectionString As String)
+    Public Sub SQLCEDropTable(ByVal strTable As String, ByVal strConnectionString As String)
         Dim strDrop As String, strSQL As String
 
         Try
-            If File.Exists(g_strDatabaseFile) AndAlso SQLCECheckTableExists(strTable, g_strConnectionString) Then
-                If SQLCECheckTableExists(strTable, g_strConnectionString) = True Then
+            If File.Exists(g_strDatabaseFile) AndAlso SQLCECheckTableExists(strTable, strConnectionString) Then
+                If SQLCECheckTableExists(strTable, strConnectionString) = True Then
 
-                    Using cn As New SqlCeConnection(g_strConnectionString)
+                    Using cn As New SqlCeConnection(strConnectionString)
 
                         cn.Open()
 
@@ -194,13 +194,13 @@ Module mdlSQLCE
     ''' Returns the affected row count. It returns 0 when the file is missing, when nothing changed,
     ''' or after a failure has been shown.
     ''' </summary>
-    Public Function SQLCEExecuteSQLStatement(ByVal strSQL As String, ByVal g_strConnectionString As String) As Integer
+    Public Function SQLCEExecuteSQLStatement(ByVal strSQL As String, ByVal strConnectionString As String) As Integer
         Dim intResult = 0
         Try
             ' Without the file the statement is skipped silently rather than opening a connection.
             If File.Exists(g_strDatabaseFile) Then
 
-                Using cn As New SqlCeConnection(g_strConnectionString)
+                Using cn As New SqlCeConnection(strConnectionString)
                     cn.Open()
 
                     Using cmd As SqlCeCommand = New SqlCeCommand(strSQL, cn)
@@ -294,7 +294,7 @@ Module mdlSQLCE
 
     End Function
 
-    Public Function SQLCEExecuteReader(ByVal strSQL As String, ByVal g_strConnectionString As String) As Object
+    Public Function SQLCEExecuteReader(ByVal strSQL As String, ByVal strConnectionString As String) As Object
 
         Dim cn As SqlCeConnection = Nothing
         Dim cmd As SqlCeCommand = Nothing
@@ -303,7 +303,7 @@ Module mdlSQLCE
         Dim intCount As Integer
 
         Try
-            cn = New SqlCeConnection(g_strConnectionString)
+            cn = New SqlCeConnection(strConnectionString)
             cn.Open()
 
             cmd = New SqlCeCommand(strSQL, cn)

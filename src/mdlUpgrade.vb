@@ -20,7 +20,7 @@ Public Module mdlUpgrade
 
             For Each uvVersion In From v In udDatabase.Versions Order By v.Version
                 If uvVersion.Version > vDatabaseVersion Then
-                    ApplyUpgradeUpgrade(scConnection, uvVersion)
+                    ApplyUpgradeVersion(scConnection, uvVersion)
                     vDatabaseVersion = uvVersion.Version
                     SetDatabaseVersion(scConnection, udDatabase, vDatabaseVersion)
                 End If
@@ -65,7 +65,7 @@ Public Module mdlUpgrade
         End Using
     End Sub
 
-    Private Sub ApplyUpgradeUpgrade(ByVal scConnection As SqlCeConnection, ByVal uvVersion As UpgradeVersion)
+    Private Sub ApplyUpgradeVersion(ByVal scConnection As SqlCeConnection, ByVal uvVersion As UpgradeVersion)
         Dim dtTable As DataTable
         Dim drResults() As DataRow, uf As UpgradeField
         ' The table list is read once; a table created by an earlier entry of this same version is
