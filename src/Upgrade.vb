@@ -286,7 +286,7 @@ Public Class UpgradeField
       End Select
 
       'Test for Null
-      If CType(drColDef("is_nullable"), Object).ToString.ToUpper = "NO" And Me.IsNullable Then Return False
+      If drColDef("is_nullable").ToString.ToUpper = "NO" And Me.IsNullable Then Return False
 
       'Test for Identity
       If CType(drColDef("is_identity"), Boolean) <> Me.IsIdentity Then Return False

@@ -33,7 +33,7 @@ Public Class clsMethods
 
         For rowCount = 0 To colCount - 1        'Export columns
 
-            sb.Append("""" & dtTable.Columns(rowCount).ColumnName.ToString & """")
+            sb.Append("""" & dtTable.Columns(rowCount).ColumnName & """")
 
             If rowCount = colCount - 1 Then
                 sb.Append(" ")

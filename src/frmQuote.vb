@@ -109,11 +109,11 @@ Public Class frmQuote
 
         Dim strContent As String = clsMethods.ExportDataTableToCSV(dt)
 
-        If strContent.ToString.Trim.Length > 0 Then
+        If strContent.Trim.Length > 0 Then
             Try
                 '-- File name
                 Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString & ".csv")
-                clsMethods.CreateCSVFile(strContent.ToString, strCSVFile, False)
+                clsMethods.CreateCSVFile(strContent, strCSVFile, False)
             Catch ex As Exception
                 Throw
             End Try
@@ -121,11 +121,11 @@ Public Class frmQuote
     End Sub
     Private Sub ExportQuoteDetails()
         Dim strContent As String = clsMethods.ExportDataTableToCSV(m_dtQuoteDetail)
-        If strContent.ToString.Trim.Length > 0 Then
+        If strContent.Trim.Length > 0 Then
             Try
                 '-- File name 
                 Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString & ".csv")
-                clsMethods.CreateCSVFile(strContent.ToString, strCSVFile, False)
+                clsMethods.CreateCSVFile(strContent, strCSVFile, False)
             Catch ex As Exception
                 Throw
             End Try

@@ -139,12 +139,12 @@ Public Class frmQuoteRivet2
         Dim strCSVData As String = clsMethods.ExportDataTableToCSV(dt)
 
         ' No file is written when the CSV text is empty or only whitespace.
-        If strCSVData.ToString.Trim.Length > 0 Then
+        If strCSVData.Trim.Length > 0 Then
             Try
                 ' The quote and its lines are written under the same name, the quote's Guid, in
                 ' two different export directories.
                 Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString() & ".csv")
-                clsMethods.CreateCSVFile(strCSVData.ToString, strExportFilePath, False)
+                clsMethods.CreateCSVFile(strCSVData, strExportFilePath, False)
             Catch ex As Exception
                 Throw
             End Try
@@ -156,10 +156,10 @@ Public Class frmQuoteRivet2
 
         Dim strCSVData As String = clsMethods.ExportDataTableToCSV(m_dtQuoteDetail)
 
-        If strCSVData.ToString.Trim.Length > 0 Then
+        If strCSVData.Trim.Length > 0 Then
             Try
                 Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString() & ".csv")
-                clsMethods.CreateCSVFile(strCSVData.ToString, strExportFilePath, False)
+                clsMethods.CreateCSVFile(strCSVData, strExportFilePath, False)
             Catch ex As Exception
                 Throw
             End Try

@@ -156,11 +156,11 @@ Public Class frmSoftwareUpdate
 
         Dim S As New SHELLEXECUTEEX
 
-        S.cbSize = Convert.ToUInt32(60)
+        S.cbSize = 60
 
-        S.dwHotKey = Convert.ToUInt32(0)
+        S.dwHotKey = 0
 
-        S.fMask = Convert.ToUInt32(0)
+        S.fMask = 0
 
         S.hIcon = IntPtr.Zero
 
@@ -255,7 +255,7 @@ Public Class frmSoftwareUpdate
         End Try
 
         ReDim dataBuffer(DataBlockSize)
-        maxVal = CInt(Fix(m_resp.ContentLength))
+        maxVal = CInt(m_resp.ContentLength)
         pbProgress.Invoke(New EventHandler(AddressOf SetProgressMax))
 
         m_fs = New FileStream(Path.Combine(GetCurrentDirectory(), m_strDownloadFileName), FileMode.Create)
