@@ -13,7 +13,6 @@ Public Class clsDBQuoteDetails
     ''' </summary>
     Public Shared Function GetQuoteRecords(ByVal guidQuoteRecID As Guid) As DataTable
         Try
-            Dim listPrams As New Generic.List(Of String)
             ' Amount is computed on each read and is not stored. For example, Quantity 3 at
             ' RetailPrice 10.00 gives 3 * 10.00 * 1.1 = 33.0. The inner join with tbProducts drops
             ' any line whose ProductID has no product row, so such lines never appear here. Rows
@@ -78,7 +77,6 @@ Public Class clsDBQuoteDetails
     ''' </summary>
     Public Shared Function GetQuoteRecords(ByVal strWorkOrderNo As String) As DataTable
         Try
-            Dim listPrams As New Generic.List(Of String)
             Dim strSQLQuery As String = "SELECT " & _
                                 "tbQuoteDetails.RecordID, " & _
                                 "tbQuoteDetails.[QuoteRecordID], " & _
@@ -133,7 +131,6 @@ Public Class clsDBQuoteDetails
     ''' </summary>
     Public Shared Function GetQuoteRecords(ByVal guidQuoteRecID As Guid, ByVal intProductID As Integer) As DataTable
         Try
-            Dim listPrams As New Generic.List(Of String)
             Dim strSQLQuery As String = "SELECT " & _
                                     "tbQuoteDetails.RecordID, " & _
                                     "tbQuoteDetails.[QuoteRecordID], " & _
@@ -195,7 +192,6 @@ Public Class clsDBQuoteDetails
                                             ByVal strServiceCode As String, _
                                             ByVal intProductID As Integer) As DataTable
         Try
-            Dim listPrams As New Generic.List(Of String)
             Dim strSQLQuery As String = "SELECT " & _
                                     "tbQuoteDetails.RecordID, " & _
                                     "tbQuoteDetails.[QuoteRecordID], " & _

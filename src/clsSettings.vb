@@ -54,7 +54,6 @@ Public Class clsSettings
     ''' save can leave the file partly written or missing.
     ''' </summary>
     Public Sub SaveSettings()
-        Dim strBinPath As String = ""
         Dim strXmlFile As String = ""
 
         strXmlFile = SettingsFile
@@ -81,7 +80,6 @@ Public Class clsSettings
         End Try
     End Sub
     Public Shared Sub SaveSettings(ByVal objSettings As clsSettings)
-        Dim strBinPath As String = ""
         Dim strXmlFile As String = ""
 
         strXmlFile = SettingsFile
@@ -157,7 +155,6 @@ Public Class clsSettings
     ''' cannot be read or parsed. No exception escapes to the caller.
     ''' </summary>
     Public Shared Function LoadSettings() As clsSettings
-        Dim strBinPath As String = ""
         Dim strXmlFile As String = ""
 
         strXmlFile = SettingsFile

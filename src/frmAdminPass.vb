@@ -15,9 +15,8 @@ Partial Public Class frmAdminPass
 		If txtPassword.Text.Trim = "<ADMIN_PASSWORD>" Then
 			Me.DialogResult = Windows.Forms.DialogResult.OK
 		Else
-			Dim strMsg As String = "Wrong password."
 			' On a mismatch the dialog stays open for another try.
-			MessageBox.Show(strMsg)
+			MessageBox.Show("Wrong password.")
 		End If
 	End Sub
 
@@ -40,7 +39,5 @@ Partial Public Class frmAdminPass
 	End Sub
 
 	Private Sub frmAdminPass_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		Dim locationX = CType(Me.txtPassword.Location.X, String)
-		Dim locationY = CType(Me.txtPassword.Location.Y, String)
 	End Sub
 End Class

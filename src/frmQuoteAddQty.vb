@@ -76,13 +76,9 @@ Public Class frmQuoteAddQty
             If tbProducts.Rows.Count > 0 Then
                 lblItemDesc.ForeColor = SystemColors.ControlText
                 Dim drProduct As DataRow = tbProducts.Rows(0)
-                Dim intID As Integer = drProduct("ID")
-                Dim strItemCode As String = drProduct("ItemCode")
-                Dim strItemDesc As String = drProduct("Description")
-
-                m_intProductID = intID
-                m_strItemCode = strItemCode
-                lblItemDesc.Text = strItemDesc
+                m_intProductID = drProduct("ID")
+                m_strItemCode = drProduct("ItemCode")
+                lblItemDesc.Text = drProduct("Description")
 
                 m_blnFoundItem = True
 

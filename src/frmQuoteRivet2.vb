@@ -480,7 +480,6 @@ Public Class frmQuoteRivet2
 
     Private Sub menuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuDelete.Click
         Dim guidID As Guid = New Guid(gridView(m_intCurrRowIndex, 0).ToString())
-        Dim strServiceCode As String = gridView(m_intCurrRowIndex, 2).ToString()
         Dim strItemCode As String = gridView(m_intCurrRowIndex, 4).ToString()
 
         If MessageBox.Show("Item: " & strItemCode & vbCrLf & vbCrLf & "Are you sure you want to delete it?", "Deleting...", _

@@ -148,11 +148,9 @@ Public Class frmSoftwareUpdate
 
         Dim Alloc As IntPtr = LocalAlloc(&H40, strLength)
 
-        Dim dest As IntPtr = Alloc
-
         Dim str() As Byte = System.Text.Encoding.Unicode.GetBytes(lpFile)
 
-        Marshal.Copy(str, 0, dest, strLength - 2)
+        Marshal.Copy(str, 0, Alloc, strLength - 2)
 
         Dim S As New SHELLEXECUTEEX
 

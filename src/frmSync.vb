@@ -10,8 +10,6 @@ Public Class frmSync
         ' "Items".
         Dim strTableName As String = objFileinfo.Name.Replace(objFileinfo.Extension, "")
         Dim insertTransaction As System.Data.SqlServerCe.SqlCeTransaction
-        Dim strRecordID As String = ""
-        Dim dtmStartTime As DateTime = Now()
 
         'Clear the table
         mdlSQLCE.ClearMobileTable(strTableName)
@@ -24,16 +22,8 @@ Public Class frmSync
         Try
             'Then create an insert statement for each line in the csv file
             Using SReader As New IO.StreamReader(strFilePath)
-                'create a 4k buffer
-                Dim mBuff(4096) As Char
                 Dim sName As New System.Text.StringBuilder
                 Dim sBuff As String
-                Dim inputRowCnt As Integer
-                Dim tempRowCounter As Integer
-                'start at beginning of the file
-                tempRowCounter = 0
-                inputRowCnt = 0
-
                 sBuff = ""
                 Cursor.Current = Cursors.WaitCursor
                 Do Until SReader.EndOfStream

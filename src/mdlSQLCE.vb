@@ -133,7 +133,6 @@ Module mdlSQLCE
     ''' Removes every row but keeps the table.
     ''' </summary>
     Public Sub SQLCEDeleteTableRecords(ByVal strTableName As String, ByVal strConnectionString As String)
-        Dim cn As New SqlCeConnection(strConnectionString)
         Dim strSQLStmt As String
 
         Try
@@ -153,7 +152,7 @@ Module mdlSQLCE
     ''' treated as an error.
     ''' </summary>
     Public Sub SQLCEDropTable(ByVal strTable As String, ByVal strConnectionString As String)
-        Dim strDrop As String, strSQL As String
+        Dim strSQL As String
 
         Try
             If File.Exists(g_strDatabaseFile) AndAlso SQLCECheckTableExists(strTable, strConnectionString) Then
@@ -163,8 +162,7 @@ Module mdlSQLCE
 
                         cn.Open()
 
-                        strDrop = "DROP TABLE " & strTable
-                        strSQL = strDrop
+                        strSQL = "DROP TABLE " & strTable
 
                         Using cmd1 As SqlCeCommand = New SqlCeCommand(strSQL, cn)
                             cmd1.CommandType = CommandType.Text
@@ -300,7 +298,6 @@ Module mdlSQLCE
         Dim cmd As SqlCeCommand = Nothing
         Dim dr As SqlCeDataReader = Nothing
         Dim strData As Object = Nothing
-        Dim intCount As Integer
 
         Try
             cn = New SqlCeConnection(strConnectionString)
