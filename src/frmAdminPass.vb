@@ -12,7 +12,7 @@ Partial Public Class frmAdminPass
 	Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
 		' Only the trimmed text is compared, so surrounding spaces are ignored, and the match is
 		' exact and case-sensitive. Setting DialogResult closes the modal dialog.
-		If txtPassword.Text.Trim = "<ADMIN_PASSWORD>" Then
+		If txtPassword.Text.Trim = g_AdminPassword Then
 			Me.DialogResult = Windows.Forms.DialogResult.OK
 		Else
 			' On a mismatch the dialog stays open for another try.
