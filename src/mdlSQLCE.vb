@@ -297,7 +297,7 @@ Module mdlSQLCE
         Dim cn As SqlCeConnection = Nothing
         Dim cmd As SqlCeCommand = Nothing
         Dim dr As SqlCeDataReader = Nothing
-        Dim strData As Object = Nothing
+        Dim objData As Object = Nothing
 
         Try
             cn = New SqlCeConnection(strConnectionString)
@@ -309,10 +309,10 @@ Module mdlSQLCE
 
             dr = cmd.ExecuteReader()
 
-            ' Each row overwrites strData, so the first column of the last row is returned. If
+            ' Each row overwrites objData, so the first column of the last row is returned. If
             ' there are no rows, Nothing is returned.
             While dr.Read()
-                strData = dr(0)
+                objData = dr(0)
             End While
 
 
@@ -329,7 +329,7 @@ Module mdlSQLCE
             End If
         End Try
 
-        Return strData
+        Return objData
 
     End Function
 
