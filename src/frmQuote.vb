@@ -110,25 +110,17 @@ Public Class frmQuote
         Dim strContent As String = clsMethods.ExportDataTableToCSV(dt)
 
         If strContent.Trim.Length > 0 Then
-            Try
-                '-- File name
-                Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString & ".csv")
-                clsMethods.CreateCSVFile(strContent, strCSVFile, False)
-            Catch ex As Exception
-                Throw
-            End Try
+            '-- File name
+            Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString & ".csv")
+            clsMethods.CreateCSVFile(strContent, strCSVFile, False)
         End If
     End Sub
     Private Sub ExportQuoteDetails()
         Dim strContent As String = clsMethods.ExportDataTableToCSV(m_dtQuoteDetail)
         If strContent.Trim.Length > 0 Then
-            Try
-                '-- File name 
-                Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString & ".csv")
-                clsMethods.CreateCSVFile(strContent, strCSVFile, False)
-            Catch ex As Exception
-                Throw
-            End Try
+            '-- File name 
+            Dim strCSVFile As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString & ".csv")
+            clsMethods.CreateCSVFile(strContent, strCSVFile, False)
         End If
 
     End Sub

@@ -140,14 +140,10 @@ Public Class frmQuoteRivet2
 
         ' No file is written when the CSV text is empty or only whitespace.
         If strCSVData.Trim.Length > 0 Then
-            Try
-                ' The quote and its lines are written under the same name, the quote's Guid, in
-                ' two different export directories.
-                Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString() & ".csv")
-                clsMethods.CreateCSVFile(strCSVData, strExportFilePath, False)
-            Catch ex As Exception
-                Throw
-            End Try
+            ' The quote and its lines are written under the same name, the quote's Guid, in
+            ' two different export directories.
+            Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDir, m_guidQuoteRecID.ToString() & ".csv")
+            clsMethods.CreateCSVFile(strCSVData, strExportFilePath, False)
         End If
 
     End Sub
@@ -157,12 +153,8 @@ Public Class frmQuoteRivet2
         Dim strCSVData As String = clsMethods.ExportDataTableToCSV(m_dtQuoteDetail)
 
         If strCSVData.Trim.Length > 0 Then
-            Try
-                Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString() & ".csv")
-                clsMethods.CreateCSVFile(strCSVData, strExportFilePath, False)
-            Catch ex As Exception
-                Throw
-            End Try
+            Dim strExportFilePath As String = IO.Path.Combine(g_strExportQuoteDetailsDir, m_guidQuoteRecID.ToString() & ".csv")
+            clsMethods.CreateCSVFile(strCSVData, strExportFilePath, False)
         End If
 
 
